@@ -103,7 +103,7 @@ Module GetCvPort
                 ' GetPrinter is declared without CharSet, so the ANSI entry point filled the
                 ' buffer; the name is counted in bytes and decoded as Shift_JIS.
                 i = lstrlen(pi5.pPortName)
-                ReDim byteBuff(i)
+                ReDim byteBuff(i - 1)
 
                 Marshal.Copy(pi5.pPortName, byteBuff, 0, i)
 

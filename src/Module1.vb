@@ -54,7 +54,7 @@ Module Module1
 
 		If len1 <> 0 Then
             '32byte アラインメント
-            len_pad = len2 Mod 32
+            len_pad = (32 - len2 Mod 32) Mod 32
             For idx = len2 To len2 + len_pad - 1
                 buf(idx) = 0
 			Next 

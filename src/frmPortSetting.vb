@@ -16,12 +16,12 @@ Friend Class frmPortSetting
 
         With Combo1
             .Items.Clear()
-            For idx = 0 To PrinterNum_DS - 1
-                .Items.Add(PrinterList(idx).Name)
+            For idx = 0 To PrinterNum - 1
+                .Items.Add(PrinterName(idx))
             Next
             ' With no printers, Printeridx becomes -1 and the form closes from its own Load, so
             ' callers must check for -1.
-            If PrinterNum_DS > 0 Then
+            If PrinterNum > 0 Then
                 .SelectedIndex = 0
             Else
                 Printeridx = -1

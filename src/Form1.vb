@@ -27,7 +27,7 @@ Friend Class Form1
 		ListPrinters()
 		frmPortSetting.ShowDialog()
 		If Printeridx = -1 Then
-			MsgBox("No printer is installed.")
+			MsgBox("No printer is installed or selected.")
 			Me.Close()
 			Exit Sub
 		End If

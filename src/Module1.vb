@@ -16,7 +16,8 @@ Module Module1
 
 	''' <summary>
 	''' Uploads the firmware file, waits for the printer to restart and shows the reported version.
-	''' Returns False only on an error status or when the post-write wait runs out.
+	''' Returns False on an empty file, an error status, a failed firmware write or when the post-write
+	''' wait runs out.
 	''' </summary>
 	Function PRINTER_FW(ByRef fname As String) As Boolean
 
@@ -155,9 +156,12 @@ Module Module1
 
                 Form1.ProgressBar1.Value = 80
                 System.Windows.Forms.Application.DoEvents()
+            Else
+                PRINTER_FW = False
             End If
         Else
             MsgBox(fname & " File Not Opend")
+            PRINTER_FW = False
         End If
 
     End Function
@@ -223,7 +227,7 @@ Module Module1
             PRINTER_TBLW_ALL = CspStat.SetColorDataVersion(CvPort, fname, len_SUML) <> 0
 
             'テーブル書き込み
-            PRINTER_TBLW_ALL = CspStat.SetColorDataWrite(CvPort, buf, len2) <> 0
+            PRINTER_TBLW_ALL = PRINTER_TBLW_ALL And CspStat.SetColorDataWrite(CvPort, buf, len2) <> 0
 
             If StrComp(Trim(fname), Trim(Form1.Label5.Text)) = 0 Then
 
@@ -325,6 +329,7 @@ Module Module1
 
         Else
             MsgBox(fname & " File Not Opend")
+            PRINTER_TBLW_ALL = False
         End If
 
     End Function

@@ -10,6 +10,8 @@ Public Class UpdaterTests
     Private Shared ReadOnly Blue As Color = ColorTranslator.FromOle(&HFF0000)
     Private Shared ReadOnly Red As Color = ColorTranslator.FromOle(&HFF)
     Private Messages As Integer
+    Private Pick As Integer
+    Private ReadOnly Answer As New Timer With {.Interval = 100}
 
     ' Lists the printers for the spooler stand-in.
     Private Shared Sub Spool(ByVal printers As String)
@@ -18,16 +20,13 @@ Public Class UpdaterTests
         Environment.SetEnvironmentVariable("SPOOLER_PRINTERS", list)
     End Sub
 
-    ' Opens Form1 as the program does, choosing the printer at pick in the Port Setting dialog and
-    ' closing any message box.
-    Private Function Open(ByVal printers As String, Optional ByVal pick As Integer = 0) As Global.Project1.Form1
-        Dim answer As New Timer With {.Interval = 100}
-        Spool(printers)
-        AddHandler answer.Tick,
+    ' Chooses the printer at Pick in the Port Setting dialog and closes any message box.
+    Public Sub New()
+        AddHandler Answer.Tick,
             Sub()
                 For Each f As Object In Application.OpenForms.Cast(Of Form).ToArray()
                     If TypeOf f Is Global.Project1.frmPortSetting AndAlso f.Visible Then
-                        f.Combo1.SelectedIndex = pick
+                        f.Combo1.SelectedIndex = Pick
                         f.Command1.PerformClick()
                     ElseIf Not TypeOf f Is Global.Project1.Form1 AndAlso f.Visible Then
                         Messages += 1
@@ -35,13 +34,19 @@ Public Class UpdaterTests
                     End If
                 Next
             End Sub
-        answer.Start()
+        Answer.Start()
+    End Sub
+
+    ' Opens Form1 as the program does.
+    Private Function Open(ByVal printers As String, Optional ByVal pick As Integer = 0) As Global.Project1.Form1
+        Spool(printers)
+        Me.Pick = pick
         Open = Global.Project1.My.MyProject.Forms.Form1
         Open.Show()
-        answer.Dispose()
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Answer.Dispose()
         Global.Project1.My.MyProject.Forms.Form1 = Nothing
         Global.Project1.My.MyProject.Forms.frmPortSetting = Nothing
     End Sub
@@ -137,5 +142,16 @@ Public Class UpdaterTests
 
         Assert.False(PRINTER_FW("FIRMWARE.BIN"))
         Assert.Equal("", Global.Project1.My.MyProject.Forms.Form1.Text1.Text)
+    End Sub
+
+    ' An empty file is said and ends the update.
+    <Fact>
+    Public Sub EmptyFileEndsTheUpdate()
+        Open("Studio" & vbTab & "USB001" & vbTab & "2048")
+        File.WriteAllBytes(Path.Combine(Global.Project1.My.MyProject.Application.Info.DirectoryPath, "EMPTY.BIN"), New Byte() {})
+
+        Assert.False(PRINTER_FW("EMPTY.BIN"))
+        Assert.False(PRINTER_TBLW_ALL("EMPTY.BIN"))
+        Assert.Equal(2, Messages)
     End Sub
 End Class

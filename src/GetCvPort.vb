@@ -77,7 +77,7 @@ Module GetCvPort
         Try
             ' With no buffer this call only reports the size needed in pcbNeeded; its return value
             ' is ignored.
-            GetPrinter(hPrinter, dwLevel, CType(Nothing, IntPtr), cbBuf, pcbNeeded)   '構造体デーサイズの取得
+            GetPrinter(hPrinter, dwLevel, IntPtr.Zero, cbBuf, pcbNeeded)   '構造体デーサイズの取得
 
             If pcbNeeded > 0 Then
             Else
